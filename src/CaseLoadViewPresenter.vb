@@ -343,22 +343,22 @@ Public Class CaseLoadViewPresenter
                 ' the final sums. An empty list leaves the item's totals unchanged.
                 item.TotalEligible = _totalwomenchildinfant
                 If localagency.PrevAllocationNr IsNot Nothing Then
-                    _totalprevallocation = _totalprevallocation + New Decimal(localagency.PrevAllocationNr)
+                    _totalprevallocation = _totalprevallocation + CDec(localagency.PrevAllocationNr)
                     item.TotalPreviousAllocation = _totalprevallocation
                 End If
                 If localagency.PrevCost IsNot Nothing Then
-                    _totalprevfoodcost = _totalprevfoodcost + New Decimal(localagency.PrevCost)
+                    _totalprevfoodcost = _totalprevfoodcost + CDec(localagency.PrevCost)
                 End If
                 ' The format drops cents and adds grouping, e.g. 1234567.4 shows as
                 ' "$1,234,567".
                 item.TotalPreviousFoodCost = _totalprevfoodcost.ToString("$###,###,###,##0")
 
                 If localagency.Part12Mn IsNot Nothing Then
-                    _totalIdealPart = _totalIdealPart + New Decimal(localagency.Part12Mn)
+                    _totalIdealPart = _totalIdealPart + CDec(localagency.Part12Mn)
                     item.TotalParticipation = _totalIdealPart
                 End If
                 If localagency.NewAllocationNr IsNot Nothing Then
-                    _totalcurrentallocation = _totalcurrentallocation + New Decimal(localagency.NewAllocationNr)
+                    _totalcurrentallocation = _totalcurrentallocation + CDec(localagency.NewAllocationNr)
                 End If
                 item.TotalAllocation = _totalcurrentallocation
                 _totalwaiting = _totalwaiting + New Decimal(localagency.WaitingListNr)
@@ -401,7 +401,7 @@ Public Class CaseLoadViewPresenter
         For Each localagency In item.cLocalAgencyCaseloadList
             If localagency.PrevAllocationNr IsNot Nothing Then
                 If Not (localagency.PrevAllocationNr = 0 Or _totalprevallocation = 0) Then
-                    localagency.PreviousPercentage = (New Decimal(localagency.PrevAllocationNr) / _totalprevallocation).ToString("0%")
+                    localagency.PreviousPercentage = (CDec(localagency.PrevAllocationNr) / _totalprevallocation).ToString("0%")
                 Else
                     localagency.PreviousPercentage = "0%"
                 End If
@@ -416,7 +416,7 @@ Public Class CaseLoadViewPresenter
             End If
             If localagency.NewAllocationNr IsNot Nothing Then
                 If Not (item.TotalAllocation = 0 Or localagency.NewAllocationNr = 0) Then
-                    localagency.NewPercentage = (New Decimal(localagency.NewAllocationNr) / _totalcurrentallocation).ToString("0%")
+                    localagency.NewPercentage = (CDec(localagency.NewAllocationNr) / _totalcurrentallocation).ToString("0%")
                 Else
                     localagency.NewPercentage = "0%"
                 End If

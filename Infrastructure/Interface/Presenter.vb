@@ -77,7 +77,7 @@ Namespace TALMEBEX.Infrastructure.Interface
         ''' </summary>
         Public Sub CloseView()
             PrepareToClose()
-            Dim view As Control = TryCast(_view, Control)
+            Dim view As System.Windows.Forms.Control = TryCast(_view, System.Windows.Forms.Control)
             If view IsNot Nothing AndAlso TypeOf view.Parent Is IWorkspace Then
                 DirectCast(view.Parent, IWorkspace).Close(view)
             End If
