@@ -123,7 +123,7 @@ Public Class CaseLoadViewPresenter
             returnList = data.cCaseloadList
             searchHashTable.Add("ExperimentalIn", False)
             returnList.FindIntheList(searchHashTable, unExperimentalList)
-            unExperimentalList.SortList("EffectiveDt", ComponentModel.ListSortDirection.Descending)
+            unExperimentalList.SortList("EffectiveDt", System.ComponentModel.ListSortDirection.Descending)
             Return unExperimentalList
         End Get
     End Property
@@ -423,7 +423,7 @@ Public Class CaseLoadViewPresenter
             End If
         Next
         ' The list is sorted by LaId only after all totals and shares are worked out.
-        item.cLocalAgencyCaseloadList.SortList("LaId", ComponentModel.ListSortDirection.Ascending)
+        item.cLocalAgencyCaseloadList.SortList("LaId", System.ComponentModel.ListSortDirection.Ascending)
         Dim _displayindex As Integer
         Dim _lastmodifieduser As String
         Dim _lastmodifieddt As Date
