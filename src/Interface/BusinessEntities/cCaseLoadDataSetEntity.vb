@@ -36,6 +36,9 @@ Namespace [Interface].BusinessEntities
         ''' read-only lists are cleared. The deleted lists stay.
         ''' </summary>
         Public Sub RemoveUnchanged()
+            ' The screen is still bound to the list and is bound anew after the save: it is not
+            ' told of the removals (Mono's binding source fails when the list runs empty here).
+            cCaseloadList.RaiseListChangedEvents = False
             For index As Integer = cCaseloadList.Count - 1 To 0 Step -1
                 Dim caseload As cCaseload = cCaseloadList(index)
                 Dim rows As ClientList(Of cLocalAgencyCaseload) = caseload.cLocalAgencyCaseloadList
@@ -47,6 +50,7 @@ Namespace [Interface].BusinessEntities
                     cCaseloadList.RemoveAt(index)
                 End If
             Next
+            cCaseloadList.RaiseListChangedEvents = True
             cParticipantManPartReadOnlyList.Clear()
             cTwelveMonCostList.Clear()
             cThreeMonCostList.Clear()
