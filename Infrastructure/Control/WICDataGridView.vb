@@ -58,6 +58,15 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         ''' <summary>
+        ''' Commits a pending edit before the current cell moves. Committing can reset the bound
+        ''' rows (the screen refreshes its totals), and Mono picks the target cell before it commits.
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If IsCurrentCellInEditMode AndAlso (columnIndex <> CurrentCellAddress.X OrElse rowIndex <> CurrentCellAddress.Y) AndAlso Not EndEdit() Then Return False
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
+
+        ''' <summary>
         ''' Keeps RowEditing on the same row when rows before it go; -1 when it goes itself.
         ''' </summary>
         Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)

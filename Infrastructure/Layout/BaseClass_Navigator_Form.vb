@@ -30,6 +30,11 @@ Namespace TALMEBEX.Infrastructure.Layout
             lblModifiedUser = New Label
             lblHeader = New Label
             lblModifiedCaption = New Label
+            baseNavigatorUserControl.Name = "baseNavigatorUserControl"
+            txtFocus.Name = "txtFocus"
+            lblmodifiedDate.Name = "lblmodifiedDate"
+            lblModifiedUser.Name = "lblModifiedUser"
+            lblHeader.Name = "lblHeader"
             SuspendLayout()
             FormBorderStyle = FormBorderStyle.None
             ClientSize = New System.Drawing.Size(800, 500)

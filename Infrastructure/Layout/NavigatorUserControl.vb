@@ -169,6 +169,7 @@ Namespace TALMEBEX.Infrastructure.Layout
             Set(ByVal value As BindingSource)
                 _bindingSource = value
                 cboList.DataSource = value
+                If value IsNot Nothing Then AddHandler value.CurrencyManager.ItemChanged, AddressOf OnSourceChanged
                 UpdateButtons()
             End Set
         End Property
@@ -212,7 +213,8 @@ Namespace TALMEBEX.Infrastructure.Layout
 
         ''' <summary>
         ''' Also puts the list back on the current record: under Mono the list can lose its
-        ''' selection when records are added or removed.
+        ''' selection when records are added or removed, or when the source's CurrencyManager is
+        ''' refreshed (the list then reloads its items and selects none).
         ''' </summary>
         Private Sub OnSourceChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _bindingSource.PositionChanged, _bindingSource.ListChanged, _bindingSource.CurrentChanged
             UpdateButtons()

@@ -3,8 +3,6 @@ Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
 Imports TALMEBEX.Infrastructure.Interface.Services
 Imports TALMEBEX.Finance.CaseLoad.Interface.BusinessEntities
 Imports TALMEBEX.Services
-Imports TALMEBEX.LoginController.Interface.Services
-Imports TALMEBEX.LoginController.Services
 
 Namespace EntityTranslators
 
@@ -25,22 +23,10 @@ Namespace EntityTranslators
             _sessionId = sessionId
         End Sub
 
-        ''' <summary>
-        ''' Uses the session ID given at construction. If none was set, it asks a new LoginService
-        ''' for the current session's ID.
-        ''' </summary>
-        Private Function GetSessionID() As Guid
-            If _sessionId.Equals(Guid.Empty) Then
-                Dim loginService As ILoginService = New LoginService()
-                Return loginService.GetSessionID()
-            End If
-            Return _sessionId
-        End Function
-
         Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cCaseLoadDataSetEntity) As TALMEBEX.Services.Finance.BusinessObjects.CaseLoadDataSetEntity
             Dim result As New TALMEBEX.Services.Finance.BusinessObjects.CaseLoadDataSetEntity
 
-            result.SessionID = GetSessionID()
+            result.SessionID = _sessionId
             For Each item As cCaseload In value.cCaseloadList
                 result.CaseloadList.Add(service.Translate(Of TALMEBEX.Services.Finance.BusinessObjects.Caseload)(item))
             Next
