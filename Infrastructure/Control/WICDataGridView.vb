@@ -66,18 +66,6 @@ Namespace TALMEBEX.Infrastructure.Control
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
         End Function
 
-        ''' <summary>
-        ''' Keeps RowEditing on the same row when rows before it go; -1 when it goes itself.
-        ''' </summary>
-        Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
-            If RowEditing >= e.RowIndex + e.RowCount Then
-                RowEditing -= e.RowCount
-            ElseIf RowEditing >= e.RowIndex Then
-                RowEditing = -1
-            End If
-            MyBase.OnRowsRemoved(e)
-        End Sub
-
     End Class
 
 End Namespace

@@ -46,12 +46,6 @@ Namespace Microsoft.Practices.EnterpriseLibrary.Validation
             _results.Add(result)
         End Sub
 
-        Public ReadOnly Property IsValid() As Boolean
-            Get
-                Return _results.Count = 0
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator(Of ValidationResult) Implements IEnumerable(Of ValidationResult).GetEnumerator
             Return _results.GetEnumerator()
         End Function

@@ -199,11 +199,10 @@ Namespace Microsoft.Practices.CompositeUI
     End Class
 
     ''' <summary>
-    ''' Objects that a work item holds. AddNew and Add build them up; Remove forgets an object and
-    ''' drops its event subscriptions.
+    ''' Objects that a work item holds. AddNew builds them; Remove forgets an object and drops its
+    ''' event subscriptions.
     ''' </summary>
     Public Class ManagedObjectCollection(Of TItem)
-        Implements IEnumerable(Of TItem)
 
         Private ReadOnly _owner As WorkItem
         Private ReadOnly _items As New List(Of TItem)
@@ -232,26 +231,9 @@ Namespace Microsoft.Practices.CompositeUI
             Return item
         End Function
 
-        Public Sub Add(ByVal item As TItem)
-            _owner.BuildUp(item)
-            _items.Add(item)
-        End Sub
-
         Public Sub Remove(ByVal item As TItem)
             If _items.Remove(item) Then _owner.TearDown(item)
         End Sub
-
-        Public Function Contains(ByVal item As TItem) As Boolean
-            Return _items.Contains(item)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of TItem) Implements IEnumerable(Of TItem).GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
 
     End Class
 

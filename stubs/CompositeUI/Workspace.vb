@@ -20,7 +20,7 @@ Namespace Microsoft.Practices.CompositeUI.WinForms
         Inherits Panel
         Implements SmartParts.IWorkspace
 
-        Public Sub Show(ByVal smartPart As Object) Implements SmartParts.IWorkspace.Show
+        Public Overloads Sub Show(ByVal smartPart As Object) Implements SmartParts.IWorkspace.Show
             Dim control As Control = DirectCast(smartPart, Control)
             control.Dock = DockStyle.Fill
             Controls.Add(control)
