@@ -141,6 +141,19 @@ Namespace Microsoft.Practices.CompositeUI
             Return Nothing
         End Function
 
+        ''' <summary>
+        ''' Looks the key up in the dictionary that select gives for this work item, then for each
+        ''' parent in turn.
+        ''' </summary>
+        Friend Function Lookup(Of TKey, TValue)(ByVal [select] As Func(Of WorkItem, Dictionary(Of TKey, TValue)), ByVal key As TKey, ByRef value As TValue) As Boolean
+            Dim workItem As WorkItem = Me
+            While workItem IsNot Nothing
+                If [select](workItem).TryGetValue(key, value) Then Return True
+                workItem = workItem.Parent
+            End While
+            Return False
+        End Function
+
         Friend Sub SetParent(ByVal parent As WorkItem)
             _parent = parent
         End Sub
@@ -176,11 +189,8 @@ Namespace Microsoft.Practices.CompositeUI
         ''' is True.
         ''' </summary>
         Public Function [Get](ByVal serviceType As Type, ByVal ensureExists As Boolean) As Object
-            Dim workItem As WorkItem = _owner
-            While workItem IsNot Nothing
-                If workItem.Services._services.ContainsKey(serviceType) Then Return workItem.Services._services(serviceType)
-                workItem = workItem.Parent
-            End While
+            Dim service As Object = Nothing
+            If _owner.Lookup(Function(w) w.Services._services, serviceType, service) Then Return service
             If ensureExists Then
                 Throw New ServiceMissingException("The service " & serviceType.FullName & " is not registered.")
             End If
@@ -255,11 +265,8 @@ Namespace Microsoft.Practices.CompositeUI
 
         Default Public ReadOnly Property Item(ByVal name As String) As IWorkspace
             Get
-                Dim workItem As WorkItem = _owner
-                While workItem IsNot Nothing
-                    If workItem.Workspaces._workspaces.ContainsKey(name) Then Return workItem.Workspaces._workspaces(name)
-                    workItem = workItem.Parent
-                End While
+                Dim workspace As IWorkspace = Nothing
+                If _owner.Lookup(Function(w) w.Workspaces._workspaces, name, workspace) Then Return workspace
                 Throw New KeyNotFoundException("No workspace is named " & name & ".")
             End Get
         End Property
@@ -285,11 +292,8 @@ Namespace Microsoft.Practices.CompositeUI
 
         Default Public ReadOnly Property Item(ByVal siteName As String) As ToolStripItemCollection
             Get
-                Dim workItem As WorkItem = _owner
-                While workItem IsNot Nothing
-                    If workItem.UIExtensionSites._sites.ContainsKey(siteName) Then Return workItem.UIExtensionSites._sites(siteName).Items
-                    workItem = workItem.Parent
-                End While
+                Dim site As ToolStrip = Nothing
+                If _owner.Lookup(Function(w) w.UIExtensionSites._sites, siteName, site) Then Return site.Items
                 Throw New KeyNotFoundException("No UI extension site is named " & siteName & ".")
             End Get
         End Property
