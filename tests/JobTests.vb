@@ -129,6 +129,7 @@ Public Class JobTests
     Public Sub SavingSendsOnlyTheChangesAndShowsTheReloadedCaseloadReadOnly()
         Using h As New Harness()
             Dim view As Form = h.OpenCaseload()
+            Harness.Click(view, ">")
             Dim id As Guid = Harness.Current(view).ID
             Harness.Click(view, "Edit")
             Harness.Type(view, 0, "NewAlloc", "1300")

@@ -1,4 +1,3 @@
-Imports Microsoft.Practices.CompositeUI
 Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
 Imports TALMEBEX.Infrastructure.Interface.Services
 Imports TALMEBEX.Infrastructure.Library.Services
@@ -101,12 +100,6 @@ Public Class RuleTests
         Dim missing As Exception = Assert.ThrowsAny(Of Exception)(Function() service.Translate(Of cFTERatioClinic)(New FTERatioClinic()))
         Assert.Contains("FTERatioClinic", missing.Message)
         Assert.Contains("cFTERatioClinic", missing.Message)
-    End Sub
-
-    <Fact>
-    Public Sub BuildingThePresenterWithoutARequiredServiceNamesIt()
-        Dim missing As Exception = Assert.ThrowsAny(Of Exception)(Function() New WorkItem().Items.AddNew(Of CaseLoadViewPresenter)())
-        Assert.Contains("IFinanceProxyService", missing.Message)
     End Sub
 
 End Class

@@ -32,25 +32,24 @@ Namespace [Interface].BusinessEntities
 
         ''' <summary>
         ''' Keeps only what is to be saved: unchanged caseloads with no new, changed or deleted
-        ''' agency rows are removed, unchanged agency rows are removed from the others, and the
+        ''' agency rows are left out, unchanged agency rows are removed from the others, and the
         ''' read-only lists are cleared. The deleted lists stay.
         ''' </summary>
         Public Sub RemoveUnchanged()
-            ' The screen is still bound to the list and is bound anew after the save: it is not
-            ' told of the removals (Mono's binding source fails when the list runs empty here).
-            cCaseloadList.RaiseListChangedEvents = False
-            For index As Integer = cCaseloadList.Count - 1 To 0 Step -1
-                Dim caseload As cCaseload = cCaseloadList(index)
+            ' The screen stays bound to the loaded list, at its position, until it is bound anew
+            ' after the save: the caseloads to save go to a list of their own.
+            Dim kept As New ClientList(Of cCaseload)
+            For Each caseload As cCaseload In cCaseloadList
                 Dim rows As ClientList(Of cLocalAgencyCaseload) = caseload.cLocalAgencyCaseloadList
                 For rowIndex As Integer = rows.Count - 1 To 0 Step -1
                     If Not (rows(rowIndex).isNew OrElse rows(rowIndex).isChanged) Then rows.RemoveAt(rowIndex)
                 Next
-                If Not (caseload.isNew OrElse caseload.isChanged) AndAlso rows.Count = 0 _
-                   AndAlso caseload.cLocalAgencyCaseloadDeletedList.Count = 0 Then
-                    cCaseloadList.RemoveAt(index)
+                If caseload.isNew OrElse caseload.isChanged OrElse rows.Count > 0 _
+                   OrElse caseload.cLocalAgencyCaseloadDeletedList.Count > 0 Then
+                    kept.Add(caseload)
                 End If
             Next
-            cCaseloadList.RaiseListChangedEvents = True
+            cCaseloadList = kept
             cParticipantManPartReadOnlyList.Clear()
             cTwelveMonCostList.Clear()
             cThreeMonCostList.Clear()
