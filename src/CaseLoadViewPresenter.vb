@@ -297,10 +297,10 @@ Public Class CaseLoadViewPresenter
 
             For Each FTERatio In _caseLoadEntity.cFTERatioClinicList
                 If Localagency.LA_ID.ToString.Trim.Equals(FTERatio.LA_ID.ToString.Trim) Then
-                    If Localagency.Part12Mn.HasValue Then
+                    If Localagency.Part12Mn.HasValue AndAlso FTERatio.FTE.HasValue AndAlso FTERatio.FTE.Value <> 0 Then
                         ' FTE ratio is twelve-month average participation per FTE, e.g. 1,200
                         ' participants over 4.0 FTE gives 300. It is only set when Part12Mn
-                        ' was found for this agency above.
+                        ' was found for this agency above and its FTE is known and not zero.
                         Localagency.FTERatio = CDec(Localagency.Part12Mn.Value) / CDec(FTERatio.FTE.Value)
                     End If
                 End If
@@ -573,7 +573,6 @@ Public Class CaseLoadViewPresenter
 
     End Sub
 
-    <CompositeUI.EventBroker.EventSubscription("Close", Thread:=CompositeUI.EventBroker.ThreadOption.UserInterface)> _
     Protected Function CheckAndSave() As Boolean
 
 

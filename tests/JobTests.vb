@@ -1,4 +1,5 @@
 Imports TALMEBEX.Infrastructure.Interface.Services
+Imports TALMEBEX.Finance.CaseLoad
 Imports TALMEBEX.Finance.CaseLoad.Interface.BusinessEntities
 Imports TALMEBEX.Services.Finance.BusinessObjects
 Imports TALMEBEX.LoginController.Services
@@ -75,6 +76,10 @@ Public Class JobTests
     Public Sub AddingCarriesTheLatestStoredNonExperimentalCaseload()
         Using h As New Harness()
             Dim view As Form = h.OpenCaseload()
+            ' Agency 2's FTE is zero and agency 3's is missing: neither gets an FTE ratio.
+            Dim presenter As CaseLoadViewPresenter = DirectCast(view.GetType().GetField("_presenter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(view), CaseLoadViewPresenter)
+            presenter.data.cFTERatioClinicList(1).FTE = 0
+            presenter.data.cFTERatioClinicList(2).FTE = Nothing
             Harness.Click(view, "Add")
             Dim added As cCaseload = Harness.Current(view)
             Assert.True(added.isNew)
@@ -85,6 +90,8 @@ Public Class JobTests
             Assert.Equal(999.99D, first.Cost12Mn)
             Assert.Equal(999.99D, first.Cost3Mn)
             Assert.Equal(300D, first.FTERatio)
+            Assert.Null(added.cLocalAgencyCaseloadList(1).FTERatio)
+            Assert.Null(added.cLocalAgencyCaseloadList(2).FTERatio)
             Assert.Null(added.cLocalAgencyCaseloadList(2).Cost12Mn)
             Assert.Equal("$1,224,903", Harness.Find(Of Label)(view, "lblTotalFoodCosts").Text)
             Dim grid As DataGridView = Harness.Find(Of DataGridView)(view, "grdCaseLoad")
