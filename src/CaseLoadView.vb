@@ -179,8 +179,8 @@ Public Class CaseLoadView
     End Sub
 
     Private Sub BindList()
-        For Each cCaselLoad As cCaseload In _presenter.Data.cCaseloadList
-            _presenter.LoadValues(cCaselLoad)
+        For Each caseLoad As cCaseload In _presenter.Data.cCaseloadList
+            _presenter.LoadValues(caseLoad)
         Next
 
     End Sub

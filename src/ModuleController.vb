@@ -51,7 +51,7 @@ Public Class ModuleController
     ''' publisher's topic string exactly.
     ''' </summary>
     <EventSubscription("nodeCaseload", Thread:=ThreadOption.UserInterface)> _
-     Public Sub OnShowOtherNames(ByVal sender As Object, ByVal e As EventArgs(Of String, String))
+     Public Sub OnShowCaseLoad(ByVal sender As Object, ByVal e As EventArgs(Of String, String))
         ' The view is typed as Object, so HeaderText and ViewName bind late and need Option
         ' Strict Off. First supplies the header and Second supplies the view name.
         Dim view As Object = ShowViewInWorkspace(Of CaseLoadView)("MainWorkspace")
