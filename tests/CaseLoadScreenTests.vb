@@ -5,9 +5,9 @@ Imports TALMEBEX.Services.Finance.BusinessObjects
 Imports TALMEBEX.LoginController.Services
 
 ''' <summary>
-''' One test a job of the Caseload screen, run through the shell as a user runs it.
+''' One test for each task of the Caseload screen, run through the shell as a user runs it.
 ''' </summary>
-Public Class JobTests
+Public Class CaseLoadScreenTests
 
     <Fact>
     Public Sub LoadingTheModuleRegistersTheTranslatorsWithTheLogin()

@@ -8,7 +8,7 @@ Imports TALMEBEX.LAClinicCountiesController.Interface.BusinessEntities
 Imports TALMEBEX.Services.Finance.BusinessObjects
 
 ''' <summary>
-''' The rules that the jobs rest on.
+''' The rules that the screen's tasks rest on.
 ''' </summary>
 Public Class RuleTests
 
